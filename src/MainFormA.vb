@@ -84,7 +84,7 @@ Public Class MainFormA
         Dim data() As Byte = {255, 4, 2, 251}
         Try
             ' Exceptions from Send go to a message box, not to the list.
-            udpServer.Send("255.255.255.255", 23, data)
+            udpServer.Send(My.Settings.BroadcastIP, 23, data)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

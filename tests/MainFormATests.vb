@@ -91,6 +91,23 @@ Public Class MainFormATests
     End Sub
 
     <Fact>
+    Public Sub Refresh_SendsProbeToSettingAndListsSentAndReply()
+        ' The probe goes to this machine only; Mono's settings provider does not read a test host's config.
+        My.MySettings.Default("BroadcastIP") = "127.0.0.1"
+        Using form As MainFormA = StartForm(), peer As New UdpClient(New IPEndPoint(IPAddress.Loopback, 23))
+            peer.Client.ReceiveTimeout = 5000
+            form.uxSend.PerformClick()
+            Assert.True(WaitFor(Function() form.uxMessageListView.Items.Count = 2))
+            Assert.Equal("127.0.0.1:23|" & HexOf("Bytes Sent: 4"), Rows(form)(1))
+            Dim sender As New IPEndPoint(IPAddress.Any, 0)
+            Assert.Equal(New Byte() {255, 4, 2, 251}, peer.Receive(sender))
+            peer.Send(New Byte() {7}, 1, sender)
+            Assert.True(WaitFor(Function() form.uxMessageListView.Items.Count = 3))
+            Assert.Equal("127.0.0.1:23|07 ", Rows(form)(2))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SendError_IsListedAsRowWithItsMessage()
         Using form As MainFormA = StartForm(), peer As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
             ' One byte over the largest UDP payload: the asynchronous send reports the error.
