@@ -36,7 +36,7 @@ Public Class MainFormATests
         Return String.Concat(System.Text.Encoding.Default.GetBytes(text).Select(Function(b) b.ToString("X2") & " "))
     End Function
 
-    Private Shared Function PortOf(ByVal peer As UdpClient) As Integer
+    Friend Shared Function PortOf(ByVal peer As UdpClient) As Integer
         Return CType(peer.Client.LocalEndPoint, IPEndPoint).Port
     End Function
 

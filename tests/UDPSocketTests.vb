@@ -5,8 +5,7 @@ Public Class UDPSocketTests
     Public Sub Bind_PortInUse_Throws()
         Using holder As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0)), components As New ComponentModel.Container()
             Dim udpServer As New UDPSocket(components)
-            Dim port As Integer = CType(holder.Client.LocalEndPoint, IPEndPoint).Port
-            Assert.Throws(Of SocketException)(Sub() udpServer.Bind("127.0.0.1", port))
+            Assert.Throws(Of SocketException)(Sub() udpServer.Bind("127.0.0.1", MainFormATests.PortOf(holder)))
         End Using
     End Sub
 
