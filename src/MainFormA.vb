@@ -29,7 +29,7 @@ Public Class MainFormA
     End Sub
 #End Region
 
-    Private Sub ServerForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MainFormA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InitializeControls()
         InitializeVariables()
     End Sub
