@@ -92,17 +92,17 @@ Public Class MainFormA
 
 #Region "Send-Receive events"
     'Called by receiver thread when data is available
-    Private Sub udpServer_DataReceived1(ByVal remoteIP As String, ByVal remotePort As Integer, ByRef dataByte() As Byte) Handles udpServer.DataReceived
+    Private Sub udpServer_DataReceived(ByVal remoteIP As String, ByVal remotePort As Integer, ByRef dataByte() As Byte) Handles udpServer.DataReceived
         'Display message
         DisplayMessage(remoteIP & ":" & remotePort, dataByte)
     End Sub
 
-    Private Sub udpServer_ErrorOccurred1(ByVal remoteIP As String, ByVal remotePort As Integer, ByVal errorMessage As String) Handles udpServer.ErrorOccurred
+    Private Sub udpServer_ErrorOccurred(ByVal remoteIP As String, ByVal remotePort As Integer, ByVal errorMessage As String) Handles udpServer.ErrorOccurred
         'Report error
         DisplayMessage(remoteIP & ":" & remotePort, errorMessage)
     End Sub
 
-    Private Sub udpServer_SendComplete1(ByVal remoteIP As String, ByVal remotePort As Integer, ByVal bytesSent As Integer) Handles udpServer.SendComplete
+    Private Sub udpServer_SendComplete(ByVal remoteIP As String, ByVal remotePort As Integer, ByVal bytesSent As Integer) Handles udpServer.SendComplete
         'Display message
         DisplayMessage(remoteIP & ":" & remotePort, "Bytes Sent: " & bytesSent.ToString)
     End Sub
