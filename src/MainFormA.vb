@@ -55,7 +55,7 @@ Public Class MainFormA
             messageString &= Hex(byteData(i)).PadLeft(2, "0"c) & " "
         Next i
         'This part makes sure the delegate is used to invoke from create/modify ui from a separate thread
-        If uxMessageListView.InvokeRequired Then
+        If Me.InvokeRequired Then
             ' Invoke blocks until the UI thread reruns this method with the same arguments.
             Dim d As New DisplayMessageDelegate(AddressOf DisplayMessage)
             Try

@@ -64,6 +64,9 @@ Public Class MainFormATests
             Dim target As New IPEndPoint(IPAddress.Loopback, Integer.Parse(form.uxPort.Text))
             peer.Send(New Byte() {1, 2, 171, 255}, 4, target)
             peer.Send(New Byte() {10}, 1, target)
+            ' Rows are added only on the window's thread, so none appear while it is busy.
+            Threading.Thread.Sleep(300)
+            Assert.Equal(1, form.uxMessageListView.Items.Count)
             Assert.True(WaitFor(Function() form.uxMessageListView.Items.Count = 3))
             Dim source As String = "127.0.0.1:" & PortOf(peer)
             Assert.Equal({source & "|01 02 AB FF ", source & "|0A "}, Rows(form).Skip(1))
